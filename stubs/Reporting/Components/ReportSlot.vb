@@ -102,18 +102,19 @@ Namespace Reporting.Components
             If band.Visible IsNot Nothing AndAlso Not CBool(parameters(band.Visible).Value) Then Return
             Dim source As Object = Manager.DataSources(band.DataSource)
             Dim properties = CType(source, ITypedList).GetItemProperties(Nothing)
-            Dim fields As String() = band.Fields.Split(","c)
             Dim table As New DataTable
-            For Each field As String In fields
-                Dim type As Type = properties(field).PropertyType
-                table.Columns.Add(field, If(Nullable.GetUnderlyingType(type), type))
+            For Each field As PropertyDescriptor In properties
+                table.Columns.Add(field.Name, If(Nullable.GetUnderlyingType(field.PropertyType), field.PropertyType))
             Next
             For Each row As Object In CType(source, IEnumerable)
-                table.Rows.Add(fields.Select(Function(f) If(properties(f).GetValue(row), DBNull.Value)).ToArray)
+                table.Rows.Add(properties.Cast(Of PropertyDescriptor).Select(Function(f) If(f.GetValue(row), DBNull.Value)).ToArray)
             Next
-            Dim rows As DataRow() = table.Select(Fill(band.Filter, parameters), If(band.Sort, band.GroupBy))
+            Dim filter As String = Fill(band.Filter, parameters)
+            Dim order As String = If(band.Sort, band.GroupBy)
+            Dim rows As DataRow() = If(order Is Nothing, table.Select(filter).OrderBy(Function(r) table.Rows.IndexOf(r)).ToArray, table.Select(filter, order))
+            Dim fields As String() = band.Fields.Split(","c)
             If band.GroupBy Is Nothing Then
-                lines.AddRange(rows.Select(Function(r) String.Join(vbTab, r.ItemArray.Select(AddressOf Format))))
+                lines.AddRange(rows.Select(Function(r) String.Join(vbTab, fields.Select(Function(f) Format(r(f))))))
                 Return
             End If
             Dim keys As String() = band.GroupBy.Split(","c)

@@ -27,7 +27,7 @@ Friend Module Harness
         Execute("INSERT INTO TaxCodes VALUES (@p0, @p1, @p2), (@p3, @p4, @p5)", "GST", "Goods and services tax", 15, "FRE", "Free", 0)
         Dim insert As String = "INSERT INTO Transactions VALUES (" & String.Join(", ", Enumerable.Range(0, 16).Select(Function(i) "@p" & i)) & ")"
         Execute(insert, "2026-07-05", "400", "GST", "Paper", 4, 80, 115, 23, 92, 3, 12, 100, 20, 80, DBNull.Value, True)
-        Execute(insert, "2026-08-10", "200", "GST", "Consulting", 5, 100, 230, 0, 230, 0, 30, 200, 0, 200, False, DBNull.Value)
+        Execute(insert, "2026-08-10", "200", "GST", "Consulting", 5, 100, 230, 0, 230, 0, 30, 200, 0, 190, False, DBNull.Value)
         Execute(insert, "2026-08-12", "200", "FRE", "Export sale", 5, 100, 500, 0, 500, 0, 0, 500, 0, 500, True, DBNull.Value)
         Execute(insert, "2026-08-20", "400", "GST", "Bank fee", 1, 100, 10, 0, 10, 0, 1, 9, 0, 9, True, True)
         Execute(insert, "2026-10-02", "400", "GST", "Late", 4, 100, 46, 0, 46, 0, 6, 40, 0, 40, False, False)
@@ -92,12 +92,12 @@ Friend Module Harness
     ''' </summary>
     Friend Function Printed(ByVal print As Action, Optional ByVal wait As Integer = 60) As String
         Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As String() = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder), {})
+        Dim start As Date = Date.Now
         print()
         For second As Integer = 1 To wait
             Threading.Thread.Sleep(1000)
             If Not IO.Directory.Exists(folder) Then Continue For
-            Dim file As String = IO.Directory.GetFiles(folder).Except(before).FirstOrDefault
+            Dim file As String = IO.Directory.GetFiles(folder).FirstOrDefault(Function(f) IO.File.GetLastWriteTime(f) >= start)
             If file Is Nothing Then Continue For
             Threading.Thread.Sleep(1000)
             Using pdftotext = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})

@@ -39,7 +39,7 @@ Public Class ReportRunTests
 
     <Fact>
     Public Sub GstCalculationSheetTotalsThePeriodByRecordType()
-        Assert.Equal({Row(1, 10, 1, 9), Row(4, 92, 12, 80), Row(5, 730, 30, 700)}, After(Preview(FenlaBexReports.GstCalculationSheet), "Record type"))
+        Assert.Equal({Row(1, 10, 1, 9), Row(4, 92, 12, 80), Row(5, 730, 30, 690)}, After(Preview(FenlaBexReports.GstCalculationSheet), "Record type"))
     End Sub
 
     <Fact>
@@ -81,7 +81,7 @@ Public Class ReportRunTests
 
     <Fact>
     Public Sub TransactionSummaryByAccountSumsByAccount()
-        Assert.Equal({Row("200", 0, 0, 730, 700), Row("400", 115, 80, 0, 0)}, After(Preview(FenlaBexReports.TransactionSummaryByAccount), "Account" & vbTab))
+        Assert.Equal({Row("200", 0, 0, 730, 690), Row("400", 115, 80, 0, 0)}, After(Preview(FenlaBexReports.TransactionSummaryByAccount), "Account" & vbTab))
     End Sub
 
     <Fact>

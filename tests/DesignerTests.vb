@@ -43,12 +43,15 @@ Public Class DesignerTests
         Using form As New RssSimpleForm
             form.Show()
             Dim shown As String() = Nothing
+            Dim modal As Boolean
             OnNextForm(Sub(preview)
                            shown = Find(Of TextBox)(preview).Lines
+                           modal = preview.Modal
                            preview.Close()
                        End Sub)
             Click(form, "Prepare")
             Assert.Equal({"Simple Report", "FenlaBex Reporting", "A report that needs no data."}, shown)
+            Assert.True(modal)
             Dim template As String = Nothing
             OnNextForm(Sub(designer)
                            template = Find(Of TextBox)(designer).Text

@@ -33,9 +33,9 @@ Module Program
                     index += 1
                 Case Else
                     Dim report = CType([Enum].Parse(GetType(FenlaBexReports), words(index)), FenlaBexReports)
-                    Dim mode As PrintModes = PrintModes.PrintPreview
+                    Dim mode As PrintModes
                     index += 1
-                    If index < words.Length AndAlso [Enum].TryParse(words(index), mode) Then index += 1
+                    If index < words.Length AndAlso [Enum].TryParse(words(index), mode) Then index += 1 Else mode = PrintModes.PrintPreview
                     ReportEngine.RunReport(report, mode, mainWindow)
             End Select
         Loop

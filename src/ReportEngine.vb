@@ -223,13 +223,12 @@ Public NotInheritable Class ReportEngine
         Dim uri As New System.UriBuilder
         uri.Path = _reportFileName
 
-        ' The resource name is the assembly name, ".Reports." and the file name, so assembly "GST"
-        ' and "Worksheet.rst" give "GST.Reports.Worksheet.rst".
-        Dim stream As System.IO.Stream = r.GetManifestResourceStream(r.GetName.Name + ".Reports." + _reportFileName)
-        Dim writer As New IO.StreamWriter(stream)
+        ' The embedded resource is read-only, so the design is written to the template of the same
+        ' name in the reports development folder, from which the resource is built.
+        Dim writer As New IO.StreamWriter(IO.Path.Combine(FenlaBex.Base.AppSettings.ReportsDevFolder, _reportFileName))
         Using writer
 
-            writer.Write(_report)
+            writer.Write(PerpetuumSoft.Framework.Serialization.XSerializationManager.Write(_report))
         End Using
 
     End Sub

@@ -238,7 +238,7 @@ Public MustInherit Class ReportInfo(Of TSource As {MicroFour.StrataFrame.Busines
                     If Not xmlCnt Is Nothing Then
                         xmlStream = New IO.StringReader(xmlCnt)
                     Else
-                        xml = New IO.StreamReader(Me.SourceFilePath).ReadToEnd
+                        xml = IO.File.ReadAllText(Me.SourceFilePath)
                         xmlStream = New IO.StringReader(xml)
                     End If
                 End If

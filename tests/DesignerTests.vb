@@ -11,11 +11,15 @@ Public Class DesignerTests
     End Sub
 
     <Fact>
-    Public Sub TestOpensTheEmbeddedTemplateWithTheWorksheetAndClosesThroughTheEngine()
+    Public Sub TestOpensTheEmbeddedTemplateWithTheWorksheetAndSavesAndClosesThroughTheEngine()
         ReportEngine.test("GstWorksheetReport")
         Dim designer = Application.OpenForms.OfType(Of DesignerForm).Last
         Assert.StartsWith("<Document Title=""GST Calculation Sheet""", Find(Of TextBox)(designer).Text)
         Assert.Equal(3, CType(designer.Designer.DataSourceManager("Report data"), Reports.GstWorksheetReportBBS).SourceBO.Count)
+        FenlaBex.Base.AppSettings.ReportsDevFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Find(Of TextBox)(designer).Text = "<Document Title=""Edited"" />"
+        Click(designer, "Save as")
+        Assert.StartsWith("<Document Title=""Edited""", IO.File.ReadAllText(IO.Path.Combine(FenlaBex.Base.AppSettings.ReportsDevFolder, "GstWorksheetReport")))
         Dim message As String = Nothing
         OnNextForm(Sub(box)
                        message = MessageText(box)

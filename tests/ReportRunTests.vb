@@ -70,7 +70,7 @@ Public Class ReportRunTests
     <Theory>
     <InlineData(FenlaBexReports.TransactionDetailAccount, "", "Consulting,Export sale,Paper,Bank fee")>
     <InlineData(FenlaBexReports.TransactionDetailAccountExpenses, "", "Paper")>
-    <InlineData(FenlaBexReports.TransactionDetailAccountIncome, " EXPORT TRANSACTIONS", "Consulting,Export sale")>
+    <InlineData(FenlaBexReports.TransactionDetailAccountIncome, " INCOME TRANSACTIONS", "Consulting,Export sale")>
     Public Sub TransactionDetailAccountListsByAccountOnALandscapeMaster(ByVal report As FenlaBexReports, ByVal suffix As String, ByVal descriptions As String)
         Dim lines = Preview(report)
         Assert.Equal("Accounts", lines(0))

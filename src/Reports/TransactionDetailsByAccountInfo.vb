@@ -58,7 +58,7 @@ Public Class TransactionDetailsByAccountInfo
             Case TransactionBO.FenlaBexTransactionTypes.Capital
                 ReportTitleSuffix = " CAPITAL TRANSACTIONS"
             Case TransactionBO.FenlaBexTransactionTypes.Income
-                ReportTitleSuffix = " EXPORT TRANSACTIONS"
+                ReportTitleSuffix = " INCOME TRANSACTIONS"
             Case Else
                 ReportTitleSuffix = ""
         End Select

@@ -53,7 +53,7 @@ Namespace Framework.Serialization
             Return _serializer.Deserialize(reader)
         End Function
 
-        Friend Shared Function Write(ByVal document As Reporting.DOM.Document) As String
+        Public Shared Function Write(ByVal document As Reporting.DOM.Document) As String
             Dim names As New XmlSerializerNamespaces
             names.Add("", "")
             Dim text As New IO.StringWriter

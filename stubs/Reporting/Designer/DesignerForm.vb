@@ -1,6 +1,7 @@
 ' Plain stand-in for the PerpetuumSoft.Reporting designer: the template's XML for editing, with a
-' "Save as" and a "Close" action. Each raises Executing first; unless a handler sets Handled,
-' "Save as" saves the edited template into the slot and "Close" closes the designer.
+' "Save as" and a "Close" action. "Save as" first puts the edited XML into the attached document,
+' as a designer edits it in place. Each raises Executing; unless a handler sets Handled, "Save as"
+' saves the document into the slot and "Close" closes the designer.
 Imports PerpetuumSoft.Framework.Serialization
 Imports PerpetuumSoft.Reporting.Components
 Imports PerpetuumSoft.Reporting.DOM
@@ -24,14 +25,18 @@ Namespace Reporting.Designer
 
         Private ReadOnly _text As New TextBox With {.Multiline = True, .ScrollBars = ScrollBars.Both, .Dock = DockStyle.Fill}
         Private _slot As ReportSlot
+        Private _document As Document
 
         Public Sub New()
             Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32}
-            Actions.Add("Save as", New DesignerAction(Sub() _slot.SaveReport(CType(XSerializationManager.Read(New IO.StringReader(_text.Text)), Document))))
+            Actions.Add("Save as", New DesignerAction(Sub() _slot.SaveReport(_document)))
             Actions.Add("Close", New DesignerAction(Sub() FindForm().Close()))
             For Each action In Actions
                 Dim button As New Button With {.Text = action.Key, .AutoSize = True}
-                AddHandler button.Click, Sub() action.Value.Execute(Me)
+                AddHandler button.Click, Sub()
+                                             If action.Key = "Save as" Then ApplyEdits()
+                                             action.Value.Execute(Me)
+                                         End Sub
                 buttons.Controls.Add(button)
             Next
             Controls.Add(_text)
@@ -43,7 +48,16 @@ Namespace Reporting.Designer
 
         Public Sub AttachDocument(ByVal slot As ReportSlot, ByVal document As Document)
             _slot = slot
+            _document = document
             _text.Text = XSerializationManager.Write(document)
+        End Sub
+
+        Private Sub ApplyEdits()
+            Dim edited = CType(XSerializationManager.Read(New IO.StringReader(_text.Text)), Document)
+            _document.Title = edited.Title
+            _document.MasterReport = edited.MasterReport
+            _document.Parameters = edited.Parameters
+            _document.Items = edited.Items
         End Sub
     End Class
 

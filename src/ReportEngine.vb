@@ -218,8 +218,6 @@ Public NotInheritable Class ReportEngine
         ' Setting Handled stops the designer from running its own save-as action.
         e.Handled = True
 
-        Dim r As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-
         Dim uri As New System.UriBuilder
         uri.Path = _reportFileName
 

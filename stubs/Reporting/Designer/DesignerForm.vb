@@ -29,14 +29,11 @@ Namespace Reporting.Designer
 
         Public Sub New()
             Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 32}
-            Actions.Add("Save as", New DesignerAction(Sub() _slot.SaveReport(_document)))
+            Actions.Add("Save as", New DesignerAction(Sub() _slot.SaveReport(_document), AddressOf ApplyEdits))
             Actions.Add("Close", New DesignerAction(Sub() FindForm().Close()))
             For Each action In Actions
                 Dim button As New Button With {.Text = action.Key, .AutoSize = True}
-                AddHandler button.Click, Sub()
-                                             If action.Key = "Save as" Then ApplyEdits()
-                                             action.Value.Execute(Me)
-                                         End Sub
+                AddHandler button.Click, Sub() action.Value.Execute(Me)
                 buttons.Controls.Add(button)
             Next
             Controls.Add(_text)
@@ -63,14 +60,17 @@ Namespace Reporting.Designer
 
     Public Class DesignerAction
         Private ReadOnly _work As Action
+        Private ReadOnly _first As Action
 
         Public Event Executing As EventHandler(Of Windows.Forms.ExecutingEventArgs)
 
-        Friend Sub New(ByVal work As Action)
+        Friend Sub New(ByVal work As Action, Optional ByVal first As Action = Nothing)
             _work = work
+            _first = first
         End Sub
 
         Friend Sub Execute(ByVal sender As Object)
+            If _first IsNot Nothing Then _first()
             Dim e As New Windows.Forms.ExecutingEventArgs
             RaiseEvent Executing(sender, e)
             If Not e.Handled Then _work()

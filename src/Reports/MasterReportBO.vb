@@ -23,9 +23,9 @@ Public Class MasterReportBO
             ' The flag is read before it is set. So in this process the first read returns False
             ' and every later read returns True. This flag is separate from the one in
             ' TransactionReportBO.
-            Dim blnCopyPasteBOCreated As Boolean = _areCustomDescriptorsEvaluated
+            Dim blnEvaluated As Boolean = _areCustomDescriptorsEvaluated
             _areCustomDescriptorsEvaluated = True
-            Return blnCopyPasteBOCreated
+            Return blnEvaluated
         End Get
     End Property
 

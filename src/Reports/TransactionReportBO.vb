@@ -32,9 +32,9 @@ Public Class TransactionReportBO
         Get
             ' The flag is read before it is set, so callers see False exactly once per process and
             ' True after that.
-            Dim blnCopyPasteBOCreated As Boolean = _areCustomDescriptorsEvaluated
+            Dim blnEvaluated As Boolean = _areCustomDescriptorsEvaluated
             _areCustomDescriptorsEvaluated = True
-            Return blnCopyPasteBOCreated
+            Return blnEvaluated
         End Get
     End Property
 

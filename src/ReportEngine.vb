@@ -145,8 +145,8 @@ Public NotInheritable Class ReportEngine
     ''' transactions.
     ''' </summary>
     Public Shared Sub DesignReport000(ByVal reportType As FenlaBexReports)
-        Dim resourceName As String = FenlaBex.Base.Common.GetResourceContent(_reportFileName, Nothing)
-        Dim s As New IO.StringReader(resourceName)
+        Dim templateXml As String = FenlaBex.Base.Common.GetResourceContent(_reportFileName, Nothing)
+        Dim s As New IO.StringReader(templateXml)
         Dim repManager As New PerpetuumSoft.Reporting.Components.ReportManager
         Dim doc As PerpetuumSoft.Reporting.DOM.Document
         Dim slot As New PerpetuumSoft.Reporting.Components.InlineReportSlot
@@ -176,8 +176,8 @@ Public NotInheritable Class ReportEngine
     ''' </summary>
     Public Shared Sub test(ByVal reportFileName As String)
         _reportFileName = reportFileName
-        Dim resourceName As String = FenlaBex.Base.Common.GetResourceContent(reportFileName, System.Reflection.Assembly.GetExecutingAssembly)
-        Dim s As New IO.StringReader(resourceName)
+        Dim templateXml As String = FenlaBex.Base.Common.GetResourceContent(reportFileName, System.Reflection.Assembly.GetExecutingAssembly)
+        Dim s As New IO.StringReader(templateXml)
         Dim repManager As New PerpetuumSoft.Reporting.Components.ReportManager
         Dim doc As PerpetuumSoft.Reporting.DOM.Document
         Dim slot As New PerpetuumSoft.Reporting.Components.InlineReportSlot

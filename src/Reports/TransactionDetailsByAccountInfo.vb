@@ -19,17 +19,17 @@ Public Class TransactionDetailsByAccountInfo
     ''' <summary>
     ''' Read when the title suffix is chosen and when the gshrepRecordType parameter is set.
     ''' </summary>
-    Private _args As TransactionBO.FenlaBexTransactionTypes
+    Private _transactionType As TransactionBO.FenlaBexTransactionTypes
 
     ''' <summary>
     ''' default constructor is a dummy
     ''' </summary>
     ''' <remarks></remarks>
-    Sub New(Optional args As TransactionBO.FenlaBexTransactionTypes = 0)
-        ' With no argument, _args is 0.
+    Sub New(Optional transactionType As TransactionBO.FenlaBexTransactionTypes = TransactionBO.FenlaBexTransactionTypes.None)
+        ' With no argument, _transactionType is None.
         MyBase.New()
 
-        _args = args
+        _transactionType = transactionType
 
     End Sub
 
@@ -37,7 +37,7 @@ Public Class TransactionDetailsByAccountInfo
         ' We load in this one as we are in report mode, not designer mode.
         If e.Parameters.Count > 0 Then
             ' gov parameter filter
-            e.Parameters("gshrepRecordType").Value = _args
+            e.Parameters("gshrepRecordType").Value = _transactionType
         End If
 
     End Sub
@@ -54,7 +54,7 @@ Public Class TransactionDetailsByAccountInfo
         ShowContentButton = True
         MasterPageHeader = "PEOM DETAILED REPORT BY ACCOUNTS"
         ' Only Capital and Income get a suffix. Every other value leaves the suffix empty.
-        Select Case _args
+        Select Case _transactionType
             Case TransactionBO.FenlaBexTransactionTypes.Capital
                 ReportTitleSuffix = " CAPITAL TRANSACTIONS"
             Case TransactionBO.FenlaBexTransactionTypes.Income
@@ -63,8 +63,8 @@ Public Class TransactionDetailsByAccountInfo
                 ReportTitleSuffix = ""
         End Select
 
-        ' The fill does not depend on _args. _args reaches the report only through the
-        ' gshrepRecordType parameter and the title suffix.
+        ' The fill does not depend on _transactionType. _transactionType reaches the report only
+        ' through the gshrepRecordType parameter and the title suffix.
         DataSource.SourceBO.FillByTypeIncludingSelection(TransactionBO.FenlaBexTransactionTypes.None)
 
         Return PrepareReport(designMode, False, Nothing)

@@ -7,16 +7,16 @@ Namespace Reports
 Public Class TransactionDetailsByDateInfo
     Inherits ReportInfo(Of TransactionReportBBS)
 
-    Private _args As TransactionBO.FenlaBexTransactionTypes
+    Private _transactionType As TransactionBO.FenlaBexTransactionTypes
 
-    Sub New(Optional args As TransactionBO.FenlaBexTransactionTypes = 0)
+    Sub New(Optional transactionType As TransactionBO.FenlaBexTransactionTypes = TransactionBO.FenlaBexTransactionTypes.None)
         MyBase.New()
-        _args = args
+        _transactionType = transactionType
     End Sub
 
     Public Overrides Sub GetReportParams(sender As Object, e As PerpetuumSoft.Reporting.Components.GetReportParameterEventArgs)
         If e.Parameters.Count > 0 Then
-            e.Parameters("gshrepRecordType").Value = _args
+            e.Parameters("gshrepRecordType").Value = _transactionType
         End If
     End Sub
 

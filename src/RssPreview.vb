@@ -41,7 +41,7 @@ Public Class RssPreview
     Private Sub ReportViewer1_DocumentLoaded(ByVal sender As Object, ByVal e As EventArgs) Handles ReportViewer1.DocumentLoaded
     End Sub
 
-    Private Sub RssNavigationPreview_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub RssPreview_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
     End Sub
     

@@ -22,7 +22,7 @@ Public MustInherit Class ReportInfo(Of TSource As {MicroFour.StrataFrame.Busines
     Private _sourceFileName As String = ""
     Private _masterPageHeader As String = ""
     Private _showContentButton As Boolean = False
-    Private _reportSourceName As String = ""
+    Private _reportDataSourceName As String = ""
     Private _hasReportMaster As Boolean = False
     Private _showPeriodOnMaster As Boolean = True
     Private _showFilterOnMaster As Boolean = True
@@ -138,10 +138,10 @@ Public MustInherit Class ReportInfo(Of TSource As {MicroFour.StrataFrame.Busines
     End Property
     Public Property ReportDataSourceName() As String Implements IReportInfo.ReportDataSourceName
         Get
-            Return _reportSourceName
+            Return _reportDataSourceName
         End Get
         Set(ByVal value As String)
-            _reportSourceName = value
+            _reportDataSourceName = value
         End Set
     End Property
 

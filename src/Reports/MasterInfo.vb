@@ -59,7 +59,7 @@ Public Class MasterInfo
             ' set our custom behaviour to never throw rendering exceptions
             ' because the frame report will return false in the first 
             ' go through the RenderPrepare layout.
-            ExceptionMode = CType(2, Rendering.ExceptionMode)
+            ExceptionMode = Rendering.ExceptionMode.SkipFailed
             DataSource.SourceBO.FillAll()
             ' True only when PrepareReport succeeds. Otherwise the function ends without a Return
             ' and yields False.

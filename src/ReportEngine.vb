@@ -87,16 +87,14 @@ Public NotInheritable Class ReportEngine
                     rptInfo.ReportSlot.Dispose()
                     rptInfo = Nothing
                 Case PrintModes.PrintDialog
-                    Dim printSettings As New System.Drawing.Printing.PrinterSettings
                     Dim dlg As New PrintDialog
                     dlg.UseEXDialog = True
 
                     ' Cancelling the dialog prints nothing. Otherwise the printer settings chosen
                     ' in it are used.
                     If dlg.ShowDialog = DialogResult.OK Then
-                        printSettings = dlg.PrinterSettings
                         Dim doc As New PerpetuumSoft.Reporting.Components.ReportPrintDocument
-                        doc.PrinterSettings = printSettings
+                        doc.PrinterSettings = dlg.PrinterSettings
                         doc.Source = reportSource
                         doc.Print()
                     End If
@@ -127,11 +125,11 @@ Public NotInheritable Class ReportEngine
                         ' A modal preview is disposed by Using after it closes. A modeless one is
                         ' only shown and focused here.
                         Using rptPreview
-                            Dim x As System.Windows.Forms.DialogResult = rptPreview.ShowDialog(_OwnerForm)
+                            rptPreview.ShowDialog(_OwnerForm)
                         End Using
                     Else
                         rptPreview.Show(_OwnerForm)
-                        Dim r As Boolean = rptPreview.Focus()
+                        rptPreview.Focus()
                     End If
 
 
@@ -186,7 +184,7 @@ Public NotInheritable Class ReportEngine
         doc = CType(PerpetuumSoft.Framework.Serialization.XSerializationManager.Read(s), PerpetuumSoft.Reporting.DOM.Document)
         slot.SaveReport(doc)
         repManager.DataSources.Add("Report data", reportDs)
-        Dim x As PerpetuumSoft.Reporting.Components.ReportSlot = repManager.Reports.Add(slot)
+        repManager.Reports.Add(slot)
 
 
         _report = doc
@@ -202,12 +200,12 @@ Public NotInheritable Class ReportEngine
 
             dsgn.Show()
         Else
-            Dim rendereddocument As PerpetuumSoft.Reporting.DOM.Document = slot.RenderDocument
+            slot.RenderDocument()
 
             Using previewForm As PerpetuumSoft.Reporting.View.PreviewForm = _
              New PerpetuumSoft.Reporting.View.PreviewForm(slot)
                 previewForm.ReportViewer.ShowContent = False
-                Dim ret = previewForm.ShowDialog()
+                previewForm.ShowDialog()
             End Using
         End If
 
@@ -218,13 +216,9 @@ Public NotInheritable Class ReportEngine
         ' Setting Handled stops the designer from running its own save-as action.
         e.Handled = True
 
-        Dim uri As New System.UriBuilder
-        uri.Path = _reportFileName
-
         ' The embedded resource is read-only, so the design is written to the template of the same
         ' name in the reports development folder, from which the resource is built.
-        Dim writer As New IO.StreamWriter(IO.Path.Combine(FenlaBex.Base.AppSettings.ReportsDevFolder, _reportFileName))
-        Using writer
+        Using writer As New IO.StreamWriter(IO.Path.Combine(FenlaBex.Base.AppSettings.ReportsDevFolder, _reportFileName))
 
             writer.Write(PerpetuumSoft.Framework.Serialization.XSerializationManager.Write(_report))
         End Using
@@ -233,7 +227,7 @@ Public NotInheritable Class ReportEngine
 
     Private Shared Sub close(ByVal sender As Object, ByVal e As PerpetuumSoft.Reporting.Windows.Forms.ExecutingEventArgs)
 
-        Dim r = MsgBox("Close")
+        MsgBox("Close")
 
     End Sub
 End Class

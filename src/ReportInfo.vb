@@ -279,7 +279,7 @@ Public MustInherit Class ReportInfo(Of TSource As {MicroFour.StrataFrame.Busines
                 ' The name must match the data source name used inside the template, or its
                 ' bindings find no data.
                 repManager.DataSources.Add(ReportDataSourceName, DataSource)
-                Dim repSlot As PerpetuumSoft.Reporting.Components.ReportSlot = repManager.Reports.Add(ReportSlot)
+                repManager.Reports.Add(ReportSlot)
 
                 ' With a master page the suffix goes only to the master's title, and the report's
                 ' own title is left unchanged. Without one it is appended here, so "Tax Summary"
@@ -299,7 +299,7 @@ Public MustInherit Class ReportInfo(Of TSource As {MicroFour.StrataFrame.Busines
                     ' its data source and slot join this manager so the main template can reach
                     ' them.
                     For Each subReport As IReportInfo In SubReports
-                        Dim result As Boolean = subReport.InitialiseReport(False, True)
+                        subReport.InitialiseReport(False, True)
                         repManager.DataSources.Add(subReport.ReportDataSourceName, subReport.DataSourceObj)
                         repManager.Reports.Add(subReport.ReportSlot)
                     Next

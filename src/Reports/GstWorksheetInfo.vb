@@ -42,7 +42,7 @@ Public Class GstWorksheetInfo
             ' With no rows the user gets a message, and False is returned before any report is
             ' prepared.
             If DataSource.SourceBO.Count = 0 Then
-                Dim intResponse As MessageFunctionType = MessageForm.ShowMessageByKey("NoRecordsToReport")
+                MessageForm.ShowMessageByKey("NoRecordsToReport")
                 Return False
             End If
 

@@ -9,14 +9,14 @@ Public Class RssSimpleForm
         AddHandler InlineReportSlot2.RenderCompleted, AddressOf ReportSlot_RenderCompleted
     End Sub
 
-    ''' <summary>
-    ''' Runs after the template shows a rendered report, opening it maximized as a dialog owned by
-    ''' this form.
-    ''' </summary>
     Private Sub RssSimpleForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
 
+    ''' <summary>
+    ''' Runs after the slot has rendered its report, opening it maximized as a dialog owned by this
+    ''' form.
+    ''' </summary>
     Private Sub ReportSlot_RenderCompleted(ByVal sender As Object, ByVal e As EventArgs)
         ' Using disposes the preview once the dialog closes.
         Using form = New PreviewForm(Me.InlineReportSlot2)

@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Gives each test a database made from schema.sql with the rows below, the way the host program
-''' gives its connection, and drives the forms a job opens.
+''' gives its connection, and drives the forms that the library opens.
 ''' </summary>
 Friend Module Harness
     Friend ReadOnly ReportsFolder As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../src/Reports"))

@@ -13,8 +13,8 @@ Public Class TransactionReportBBS
     Inherits BusinessBindingSource(Of TransactionReportBO)
 
     ''' <summary>
-    ''' Both TaxSummaryTaxCodeInfo and TransactionDetailsByAccountInfo use this type as their report
-    ''' data source.
+    ''' The transaction reports, TaxSummaryTaxCodeInfo and TransactionDetailsByAccountInfo among
+    ''' them, use this type as their report data source.
     ''' </summary>
     Public Sub New()
         MyBase.new()

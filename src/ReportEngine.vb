@@ -21,13 +21,13 @@ Public NotInheritable Class ReportEngine
         Dim rptInfo As IReportInfo = Nothing
         Select Case rptType
             Case FenlaBexReports.TaxSummary
-                rptInfo = New reports.TaxSummaryTaxCodeInfo
+                rptInfo = New Reports.TaxSummaryTaxCodeInfo
             Case FenlaBexReports.TaxSummaryAccountType
-                rptInfo = New reports.TaxSummaryAccountTypeTaxCodeInfo
+                rptInfo = New Reports.TaxSummaryAccountTypeTaxCodeInfo
             Case FenlaBexReports.TaxSummaryTaxCodeAccountType
-                rptInfo = New reports.TaxSummaryTaxCodeAccountTypeInfo
+                rptInfo = New Reports.TaxSummaryTaxCodeAccountTypeInfo
             Case FenlaBexReports.TaxDetail
-                rptInfo = New reports.TaxDetailsInfo
+                rptInfo = New Reports.TaxDetailsInfo
             Case FenlaBexReports.GstCalculationSheet
                 rptInfo = New Reports.GstWorksheetInfo
             Case FenlaBexReports.TransactionDetail
